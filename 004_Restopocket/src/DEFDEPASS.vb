@@ -1,0 +1,7 @@
+''' <summary>
+''' This module declares no members.
+''' </summary>
+Module ModDefDépass
+
+
+End Module
