@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Data;
 
 namespace CalviRel
@@ -58,6 +59,15 @@ namespace CalviRel
         /// <returns>Number of rows impacted, or -100 on error</returns>
         public int ExecuteQuery(string QuerySt)
         {
+            return ExecuteQuery(QuerySt, null);
+        }
+
+        /// <summary>
+        /// Execute an SQL query whose values are passed as parameters (name, value).
+        /// </summary>
+        /// <returns>Number of rows impacted, or -100 on error</returns>
+        public int ExecuteQuery(string QuerySt, Dictionary<string, object> Params)
+        {
             try
             {
 	            // A new connection is opened and disposed per call; nothing uses the myConnection
@@ -68,6 +78,7 @@ namespace CalviRel
 	
 	                using (var cmd = new MySql.Data.MySqlClient.MySqlCommand(QuerySt, con))
 	                {
+	                    AddParameters(cmd, Params);
 	                    return cmd.ExecuteNonQuery();
 	                }
 	            }
@@ -99,6 +110,14 @@ namespace CalviRel
         /// <returns>DataTable, ou null en cas d'erreur</returns>
         public DataTable getDataTable(string queryString, bool withError)
         {
+            return getDataTable(queryString, null, withError);
+        }
+
+        /// <summary>
+        /// Pass an SQL query whose values are passed as parameters (name, value) and return DataTable, or null on error
+        /// </summary>
+        public DataTable getDataTable(string queryString, Dictionary<string, object> Params, bool withError = true)
+        {
             try
             {
 	            using (var con = new MySql.Data.MySqlClient.MySqlConnection(getConnectionString()))
@@ -107,6 +126,7 @@ namespace CalviRel
 	                    
 	                using (var adapter = new MySql.Data.MySqlClient.MySqlDataAdapter(queryString,con))
 	                {
+	                     AddParameters(adapter.SelectCommand, Params);
 	                     DataTable dTab = new DataTable();
 	                     adapter.Fill(dTab);
 	                     return dTab;
@@ -124,7 +144,14 @@ namespace CalviRel
             }   
         }
 
-       
+        private static void AddParameters(MySql.Data.MySqlClient.MySqlCommand cmd, Dictionary<string, object> Params)
+        {
+            if (Params == null) return;
+            foreach (KeyValuePair<string, object> p in Params)
+            {
+                cmd.Parameters.AddWithValue(p.Key, p.Value);
+            }
+        }
 
     }
 }
