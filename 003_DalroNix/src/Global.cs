@@ -6,6 +6,7 @@ namespace DalroNix
         public static string port;
         public static string dbname;
         public static string ShopId;
+        public static string NotifServer;
         public static string Hash;
     }
 }

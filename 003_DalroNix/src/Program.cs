@@ -45,6 +45,8 @@ namespace DalroNix
 
                 Global.dbname = CalviRel.clsXML.READ_XML("db", "nom_base");
                 Global.ShopId = CalviRel.clsXML.READ_XML("DataServer", "shopid");
+                Global.NotifServer = CalviRel.clsXML.READ_XML("DataServer", "notifserver");
+                if (Global.NotifServer == "") Global.NotifServer = "http://notifications.example";
 
                 DALIsAlive = new System.Threading.Timer(DoSomething, null, 0, 60000);
 
@@ -89,13 +91,13 @@ namespace DalroNix
                 if (Global.ShopId == "") return;
                 using (WebClient wc = new WebClient())
                 {
-                    string Url = "http://notifications.example/notif?ShopId=" + Global.ShopId;
+                    string Url = Global.NotifServer + "/notif?ShopId=" + Global.ShopId;
                     var json = wc.DownloadString(Url);
                     List<OnlineNotif> notif = JsonConvert.DeserializeObject<List<OnlineNotif>>(json);
                     foreach (OnlineNotif notification in notif)
                     {
                         Global.objDAL.NewOnlineNotif(notification.Table, notification.Message);
-                        string delUrl = "http://notifications.example/notif/delete?id=" + notification.id.ToString();
+                        string delUrl = Global.NotifServer + "/notif/delete?id=" + notification.id.ToString();
                         var wc2 = new WebClient();
                         wc2.DownloadString(delUrl);
                         Global.objDAL.AddLog("new Online Notification from " + notification.Table.ToString() + " - " + notification.Message);

@@ -26,4 +26,14 @@ Public Class btn_lbl
         lbl.BackColor = col_back
         lbl.ForeColor = col_fore
     End Sub
+    ' The label covers the whole control: pass its clicks on to the control.
+    Private Sub lbl_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbl.Click
+        OnClick(e)
+    End Sub
+    Private Sub lbl_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lbl.MouseDown
+        OnMouseDown(e)
+    End Sub
+    Private Sub lbl_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lbl.MouseUp
+        OnMouseUp(e)
+    End Sub
 End Class

@@ -91,8 +91,8 @@ Public Class frm_groupe_options
         If LANMELIN0201.ot_100 = 1 Then
             lst_options.Font = New System.Drawing.Font("Arial", 12, FontStyle.Regular)
         End If
-        lst_options.Columns.Add(UCase(tableau_lng(201)), 330 / LANMELIN0201.Largeur_screen, HorizontalAlignment.Left)
-        lst_options.Columns.Add(UCase(tableau_lng(008)), 100 / LANMELIN0201.Largeur_screen, HorizontalAlignment.Right)
+        lst_options.Columns.Add(UCase(tableau_lng(201)), CInt(330 / LANMELIN0201.Largeur_screen), HorizontalAlignment.Left)
+        lst_options.Columns.Add(UCase(tableau_lng(008)), CInt(100 / LANMELIN0201.Largeur_screen), HorizontalAlignment.Right)
         lst_options.SmallImageList = Restaurant.ImageList1
         lst_options.Refresh()
 

@@ -2649,9 +2649,9 @@ GestError:
 
         Call READ_PARAGEN(12)
         dateserv = param.dt1
-        ' Both paths are the folder of the running assembly, taken from its CodeBase.
-        cheminl = Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) & "\"
-        diskv = Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) & "\"
+        ' Both paths are the folder of the executable.
+        cheminl = AppContext.BaseDirectory
+        diskv = AppContext.BaseDirectory
 
         Call READ_PARAGEN(14)
         ancnivop = param.ent1

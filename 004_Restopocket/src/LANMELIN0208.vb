@@ -34,6 +34,7 @@ err_:
 
         On Error GoTo err_
         Dim rep As Integer
+        Dim quantite
         With Resto_pocket.Restaurant
 
             ' contmenu is forced to 1 here, so only art.cat decides which menu adjustment below
@@ -51,7 +52,6 @@ err_:
             Call READ_UNE_LIGNE_TABLE(Val(numtabl), dateserv, numlignrep)
 
             Dim etat_ligne_old As String
-            Dim quantite
             ' State and quantity are kept in locals because the line is deleted further down.
             etat_ligne_old = Table.etatl
             quantite = Table.qt
@@ -253,7 +253,7 @@ err_:
     End Sub
 
 
-    Public Sub chargecais(ByRef numcnouv, ByRef a As String)
+    Public Sub chargecais(ByRef numcnouv As Object, ByRef a As String)
         Dim b As String, c As String
         'affectation du nouveau numero de caisse pour la facture totale et le p_jour
         c = ""

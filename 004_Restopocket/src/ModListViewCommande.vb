@@ -6,6 +6,8 @@ Imports System.Windows.Forms
 ''' widths that were set elsewhere.
 ''' </summary>
 Module ModListViewCommande
+	Dim otp As Boolean
+	Dim numerror As Integer
 	
 	''' <summary>
 	''' Column widths divide a base pixel size by Largeur_screen. With Largeur_screen = 2, the first
@@ -166,7 +168,8 @@ gestmachin:
 			' If GestErreur returns 1, the failing line is retried; if it returns 2, that line is
 			' skipped. Any other result ends the routine with the labels partly set and otp
 			' possibly still True.
-			Select Case GestErreur(numerror, Err.Source, Err.Description)
+			Call GestErreur(numerror, Err.Source, Err.Description)
+			Select Case numerror
 				Case 1
 					Resume
 				Case 2

@@ -287,6 +287,7 @@ Module ModVariable
     Public tab_tarif_zone(5) As Integer 'tableau qui contient le taux de chaque zone
 
     Public myCSB As New MySqlConnectionStringBuilder
+    Public ANC_MODE_GEST_SERV As String
     '----------------------------------------
 
 	Public Sub reponse()

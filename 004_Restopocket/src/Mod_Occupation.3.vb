@@ -280,6 +280,23 @@ MsgErreur_2:
         Exit Sub
     End Sub
 
+    ''' <summary>
+    ''' Moves the lines of a split note from one chp_regl_mux mark to another: C is the part being
+    ''' paid, R a part already settled.
+    ''' </summary>
+    Public Sub UPDATE_REGL_MUX_TABLE(ByVal numero_TABLE As Integer, ByVal la_date As String, ByVal ancien As String, ByVal nouveau As String)
+        Dim date_sans_hd As String = la_date
+        FormattageDate(date_sans_hd)
+        ex_comm.Parameters.Clear()
+        ex_comm.CommandText = " UPDATE tbl_table SET chp_regl_mux = :nouveau WHERE chp_table LIKE :chp_table AND chp_date LIKE :chp_date AND chp_regl_mux = :ancien "
+        ex_comm.Parameters.AddWithValue("nouveau", nouveau)
+        ex_comm.Parameters.AddWithValue("chp_table", CStr(numero_TABLE))
+        ex_comm.Parameters.AddWithValue("chp_date", date_sans_hd)
+        ex_comm.Parameters.AddWithValue("ancien", ancien)
+        ex_comm.ExecuteNonQuery()
+        ex_comm.Parameters.Clear()
+    End Sub
+
     '.'--------------------------------------------------------------------------------------------------------------------------
     Public Sub REQ_TABLE(ByRef numero_TABLE As Integer, ByRef la_date As String, ByRef req As String, Optional ByVal classifier_article_ordre_saisie As Integer = 0)
         'parm REF_coresp

@@ -62,7 +62,7 @@ L0:     Err.Source = "READ_XML"
         oDvpDOMDocument.GetElementsByTagName(titre).Item(0).SelectSingleNode(section).InnerText = chaine_a_ecrire
         '-Quitte l'objet avec sauvegarde sur disque
 
-        oDvpDOMDocument.Save(Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) & "\configuration.xml")
+        oDvpDOMDocument.Save(Path.Combine(AppContext.BaseDirectory, "configuration.xml"))
 
         Exit Sub
 

@@ -25,10 +25,10 @@ Partial Public Class Restaurant
         '*************
 
         oDvpDOMDocument = New System.Xml.XmlDocument()
-        cheminl = (IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName.CodeBase))
-        ' configuration.xml is read from the folder of the running assembly, and the READ_XML
+        cheminl = AppContext.BaseDirectory
+        ' configuration.xml is read from the folder of the executable, and the READ_XML
         ' calls below depend on it being loaded first.
-        oDvpDOMDocument.Load(cheminl & "\configuration.xml")
+        oDvpDOMDocument.Load(IO.Path.Combine(cheminl, "configuration.xml"))
         '--------------------------------
 
         READ_XML("defaut", "option_6", cacher_bar_des_taches)
@@ -324,7 +324,7 @@ Erreur:
         If fin = 2 Then Resume Next
     End Sub
 
-    Private Sub lblCouvert_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FrameCouvert.Click
+    Private Sub lblCouvert_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FrameCouvert.Click, lblCouvert.Click, lbl_titre_Couvert.Click
         On Error GoTo Erreur
 
         ' Only acts with a table selected and position 25 of AutorisationNiveau set to 1. An ext
@@ -346,7 +346,7 @@ Erreur:
         If fin = 2 Then Resume Next
     End Sub
 
-    Private Sub lblServeur_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles frameServeur.Click
+    Private Sub lblServeur_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles frameServeur.Click, lblServeur.Click, lbl_titre_Serveur.Click
         Dim SERVEUR_selection As String = ""
         On Error GoTo Erreur
 
@@ -369,7 +369,7 @@ Erreur:
         If fin = 2 Then Resume Next
     End Sub
 
-    Private Sub lblTable_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles frameTable.Click
+    Private Sub lblTable_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles frameTable.Click, lblTable.Click, lbl_titre_table.Click
         Dim reponse_YN As String = ""
         On Error GoTo Erreur
         ' Reset first so that a RepChoix left from an earlier call cannot open the transfer block

@@ -38,6 +38,37 @@ Err_cmdAnnul_Click:
 
     End Sub
     Private Sub cmdValide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdValide.Click
+        Dim reponse As Integer
+        Dim fichier As String
+        On Error GoTo Err_cmdValide_Click
+
+        ' The first Valider moves the keypad from the meal count to the amount.
+        If tour = 0 Then
+            tour = 1
+            Me.lblNouveau.ForeColor = Drawing.Color.Black
+            Me.lblNouvNb.ForeColor = Drawing.Color.Black
+            Me.lblMontant.ForeColor = Drawing.Color.Red
+            Me.lblMtNb.ForeColor = Drawing.Color.Red
+            Exit Sub
+        End If
+
+        ' The second one issues the note: the handheld prints only through the till's spooler.
+        fichier = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(fichier, Me.lblAncien.Text & vbCrLf & Me.lblAncNb.Text & vbCrLf & Me.lblNouveau.Text & " " & nbrepa & vbCrLf & Me.lblMontant.Text & " " & mt & apmt & " " & Me.lblDevise.Text & vbCrLf)
+        PText_envoi(fichier)
+
+        Me.Close()
+        Exit Sub
+
+Err_cmdValide_Click:
+        Err.Source = "frmNoteCl.cmdValide"
+        Call GestErreur(reponse, Err.Source, Err.Description)
+        Select Case reponse
+            Case 1
+                Resume
+            Case 2
+                Resume Next
+        End Select
 
     End Sub
 
@@ -128,7 +159,7 @@ Err_ferme_frmNoteClient:
 
     End Sub
 
-    Private Sub lblAncien_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub lblAncien_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lblAncien.Click
         Dim reponse As Integer
         On Error GoTo Err_lblAncien_Click
 

@@ -13,6 +13,7 @@ Partial Public Class frmPayement
 
 	Dim saisie_decim, lendecimal, negint As Object
 	Dim totnote As Decimal
+	Dim total_partage As Decimal
 
 	Dim num_reglement As Integer
 	Dim quantite As Single
@@ -242,7 +243,7 @@ err_cmdPayement_Click:
 		On Error GoTo err_cmdValider_Click
 		' The bill is not fully paid. The payments so far are copied into Table_descript and
 		' saved, and the table is left unsettled.
-		If reste > 0 Then
+		If reste > 0 Or etat_partage = 1 Then
 			panel_info.Left = 0
 			panel_info.Top = 0
 
@@ -253,6 +254,15 @@ err_cmdPayement_Click:
 
 			Me.Refresh()
 
+			' A paid split part keeps the table open: change comes out of method 1 as below, and
+			' its lines are marked R, settled.
+			If reste <= 0 Then
+				If reste < 0 Then
+					mt_regl(1) = mt_regl(1) + reste
+					AJOUT_REGLEMENT_DEVIS(Format(devise_en_cours, ""), "1", "1", Replace(reste, le_point, la_virgule), Format(taux_devise_en_cours, ""), Format(Table_descript.cle_primaire, ""), Format(dateserv, ""), Format(etat_partage, ""), 1)
+				End If
+				UPDATE_REGL_MUX_TABLE(Val(numtabl), dateserv, "C", "R")
+			End If
 			For index = 1 To 12
 				Table_descript.regl(index) = mt_regl(index)
 			Next
@@ -523,8 +533,14 @@ err_cmdValider_Click:
 			' Lines in state O, A, R or P are left out of the bill total.
 			If Table.etatl <> "O" And Table.etatl <> "A" And Table.etatl <> "R" And Table.etatl <> "P" Then
 				totnote = totnote + Table.qt * Table.pv
+				' Lines marked C are the part of a split note being paid (frm_part_note).
+				If Table.regl_mux = "C" Then
+					etat_partage = 1
+					total_partage = total_partage + Table.qt * Table.pv
+				End If
 			End If
 		Next
+		If etat_partage = 1 Then totnote = total_partage
 
 		saisie_decim = 0
 		lendecimal = 0
@@ -546,6 +562,7 @@ err_cmdValider_Click:
 		' The remainder excludes payments already stored on the ticket. A bill of 60 with 20
 		' already paid leaves 40.
 		reste = totnote - total_breg
+		If etat_partage = 1 Then reste = totnote
 		lblReste.Text = Format(CDec(reste), format_prix)
 		lblMtSaisie.Text = mtsaisie
 		ligaff_regl = 15

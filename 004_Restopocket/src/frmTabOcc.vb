@@ -7,7 +7,7 @@ Public Class frmTabOcc
     Public Sub rempli_lv_lst_table(ByRef LV As ListView)
 
         LV.Columns.Clear()
-        LV.Columns.Add(UCase(tableau_lng(14)), 200 / Largeur_screen, HorizontalAlignment.Right)
+        LV.Columns.Add(UCase(tableau_lng(14)), CInt(200 / Largeur_screen), HorizontalAlignment.Right)
         LV.Columns.Add("", 0, HorizontalAlignment.Left)
         LV.View = View.LargeIcon
         LV.SmallImageList = Restaurant.ImageList1

@@ -19,12 +19,12 @@ Public Class frm_lst_table
         LV.Clear()
 
         LV.Columns.Add("", 0, HorizontalAlignment.Left)
-        LV.Columns.Add("Tbl", (70 / Largeur_screen), HorizontalAlignment.Right)
-        LV.Columns.Add("Srv", (65 / Largeur_screen), HorizontalAlignment.Right)
-        LV.Columns.Add(tableau_lng(199), (60 / Largeur_screen), HorizontalAlignment.Right)
-        LV.Columns.Add(UCase(tableau_lng(18)), (120 / Largeur_screen), HorizontalAlignment.Right)
-        LV.Columns.Add(tableau_lng(208), (80 / Largeur_screen), HorizontalAlignment.Left)
-        LV.Columns.Add(UCase(tableau_lng(320)), (100 / Largeur_screen), HorizontalAlignment.Right)
+        LV.Columns.Add("Tbl", CInt(70 / Largeur_screen), HorizontalAlignment.Right)
+        LV.Columns.Add("Srv", CInt(65 / Largeur_screen), HorizontalAlignment.Right)
+        LV.Columns.Add(tableau_lng(199), CInt(60 / Largeur_screen), HorizontalAlignment.Right)
+        LV.Columns.Add(UCase(tableau_lng(18)), CInt(120 / Largeur_screen), HorizontalAlignment.Right)
+        LV.Columns.Add(tableau_lng(208), CInt(80 / Largeur_screen), HorizontalAlignment.Left)
+        LV.Columns.Add(UCase(tableau_lng(320)), CInt(100 / Largeur_screen), HorizontalAlignment.Right)
 
         LV.SmallImageList = Restaurant.ImageList1
         LV.Refresh()

@@ -338,7 +338,50 @@ GestErr:
         End Select
     End Sub
 
+    ''' <summary>
+    ''' Pays the lines moved to the separate bill through the payment screen, as cmd_paiement pays
+    ''' the whole note. They are marked C while it is open; a part left unpaid is unmarked after.
+    ''' </summary>
     Private Sub btn_encaisser_ClickEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btn_encaisser.Click
+        On Error GoTo GestErr
+        Dim req As String = ""
+        Dim _DataSet As New Devart.Data.MySql.MySqlDataSet
+        Dim _dAdapter As New Devart.Data.MySql.MySqlDataAdapter
+        Dim ligne As System.Windows.Forms.ListViewItem
+        Dim reponse As Integer
+
+        If LVVersModif.Items.Count <= 0 Then Exit Sub
+        If par_paym <> "O" Or Mid(AutorisationNiveau, 19, 1) = 0 Then
+            Beep()
+            Exit Sub
+        End If
+
+        ' Column 1 holds the line's position in the note as afichelanoteMultiple read it.
+        Call REQ_TABLE(Val(numtabl), dateserv, req, 0)
+        ex_comm.CommandText = req
+        ex_comm.Connection = Restaurant.conn
+        _dAdapter.SelectCommand = ex_comm
+        _dAdapter.Fill(_DataSet, "REQ_TABLE")
+        For Each ligne In LVVersModif.Items
+            Call READ_LN_TABLE(_DataSet.Tables("REQ_TABLE").Rows(Val(ligne.SubItems(1).Text)))
+            Table.regl_mux = "C"
+            Call UPDATE_TABLE(Val(numtabl), Table.num_ln, dateserv)
+        Next
+
+        Me.Close()
+        Call payement()
+        Call UPDATE_REGL_MUX_TABLE(Val(numtabl), dateserv, "C", "")
+        Call afichelanote()
+        Exit Sub
+GestErr:
+        Err.Source = "frm_partNote.btn_encaisser"
+        GestErreur(reponse, Err.Source, Err.Description)
+        Select Case reponse
+            Case 1
+                Resume
+            Case 2
+                Resume Next
+        End Select
     End Sub
 
     ''' <summary>
