@@ -494,6 +494,9 @@ GestError:
         Dim _dAdapter_Loc As MySqlDataAdapter = New MySqlDataAdapter()
         Dim req As String = ""
 
+        ' A new load (the synchronisation) replaces the rows instead of adding to them.
+        _DataSet_gen.Clear()
+
         'Chargement de la table article | corespondance des
         req = ""
         req = req & " SELECT * FROM corres_des "
@@ -2707,7 +2710,7 @@ GestError:
 
         occ.servocc = numserv
         Mid(occ.etatocc, 1, 1) = "O"
-        Call UPDATE_OCCUPATION(Val(numtabl), 1, 0, 0, 0)
+        Call UPDATE_OCCUPATION(Val(numtabl), 1, 1, 0, 0)
 
         numeroserveur = numserv
         numserv = 0
@@ -2764,6 +2767,7 @@ GestError:
         Call UPDATE_OCCUPATION(Val(ntbl), 1, 0, 0, 0)
 
         numtabl = ntbl
+        Restaurant.lblTable.Text = numtabl
         ntbl = ""
 
         Exit Sub

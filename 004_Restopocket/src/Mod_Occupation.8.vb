@@ -150,6 +150,8 @@ erreur:
         Else
             ex_comm.Parameters.Clear()
             INSERT_CAISSE_READ(numero_LANMELIN, la_date)
+            ' The new record is all zero, so the totals start from zero too.
+            enrcais = New caisse()
         End If
 
         Exit Sub

@@ -400,6 +400,7 @@ Erreur:
             Select Case reponse_YN
                 Case "O"
                     Call lireNote()
+                    lblTable.Text = numtabl
                     nivop = ancnivop
                     vemp = 1
                     cmdOcc.BackColor = Color.Beige

@@ -518,6 +518,8 @@ err_cmdValider_Click:
 		End If
 
 		totnote = 0
+		etat_partage = 0
+		total_partage = 0
 		tableau_select = CInt(Val(numtabl))
 		object26 = dateserv
 		REQ_TABLE(tableau_select, object26, sql_requete, 0)

@@ -82,7 +82,7 @@ bug:
 
         ' numa is a string; with the late-bound "+", "2" + 1 gives 3, the num_caisse of the
         ' current till.
-        cmbCaisse.SelectedValue = numa + 1
+        cmbCaisse.SelectedValue = CInt(numa + 1)
         lbl_caisse.Text = Trim(cmbCaisse.Text)
 
         numcnouv = 0

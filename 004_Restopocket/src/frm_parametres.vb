@@ -25,8 +25,8 @@ Public Class frm_parametres
 
         ' The stored "numc" is the till number minus one, so one is added here to select the
         ' matching num_caisse. For example, a stored "2" selects till 3.
-        cmbCaisse.SelectedValue = Val(NOMCAISSE) + 1
-        cmbTacOcc.SelectedValue = Val(NewValue)
+        cmbCaisse.SelectedValue = CInt(Val(NOMCAISSE) + 1)
+        cmbTacOcc.SelectedValue = CInt(Val(NewValue))
 
         Dim TEMP As String
         TEMP = ""
