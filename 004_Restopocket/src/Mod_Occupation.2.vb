@@ -279,6 +279,7 @@ Erreur:
         ex_comm.CommandText = requette
         ex_comm.ExecuteNonQuery()
         ex_comm.Parameters.Clear()
+        Table_descript.num_commande_ticket = Val(xi_numero_commande_impression)
 
 
         Exit Sub

@@ -232,8 +232,10 @@ Partial Public Class Restaurant
         End If
         If recu = "annule_ln" Or recu = "annule_of_ln" Or recu = "PERTE" Then
             If LV.Items.Count > 0 Then
+                ' A course row's number is a tbl_asuivre id, which may be an order line's number too.
+                If LV.FocusedItem IsNot Nothing AndAlso LV.FocusedItem.SubItems(6).Text = "1" Then Exit Sub
                 For i1 = 0 To LV.Items.Count - 1
-                    If LV.Items(i1).Text = nlig Then
+                    If LV.Items(i1).Text = nlig And LV.Items(i1).SubItems(6).Text <> "1" Then
 
                         LV.Focus()
                         LV.Items(i1).Focused = True

@@ -196,7 +196,7 @@ Partial Public Class Restaurant
         ElseIf Table.etatl = "A" Then
 
             For r = 0 To LV.Items.Count - 1
-                If LV.Items(r).Text = nlig Then
+                If LV.Items(r).Text = nlig And LV.Items(r).SubItems(6).Text <> "1" Then
                     LV.Items.RemoveAt(r)
                     Exit For
                 End If
