@@ -59,6 +59,8 @@ Friend NotInheritable Class Poste
             ' A start in the same process loads the catalogue again: it goes into new tables, as the
             ' dialogs still bound to the old ones would query on their row changes.
             _DataSet_gen.Tables.Clear()
+            ' As in a new process, no course is current yet.
+            asuivre = 0
             Ensuite("frmLogPass", Sub(f)
                                       Dim login = DirectCast(f, frmLogPass)
                                       login.cmb_Serv.Text = "ADMIN"
