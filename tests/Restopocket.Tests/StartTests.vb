@@ -1,5 +1,3 @@
-Imports MySql.Data.MySqlClient
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
@@ -7,29 +5,16 @@ Imports MySql.Data.MySqlClient
 ''' open, logging in through frmLogPass as the seeded user ADMIN (password 1234).
 ''' </summary>
 Public Class StartTests
-    Private Const Base As String = "server=127.0.0.1;user id=root;database=restau_test_pocket;SslMode=none"
-
-    Private Shared Function Sql(ByVal texte As String, ByVal ParamArray valeurs() As Object) As Object
-        Using cn As New MySqlConnection(Base)
-            cn.Open()
-            Dim cmd As New MySqlCommand(texte, cn)
-            For i As Integer = 0 To valeurs.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, valeurs(i))
-            Next
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
     <Fact>
     Public Sub Start_registers_the_handheld_and_shows_words_keys_and_tabs_after_login()
         Dim fichier As String = IO.Path.Combine(AppContext.BaseDirectory, "configuration.xml")
         Dim xml As String = IO.File.ReadAllText(fichier)
-        Dim etat1 As String = Sql("SELECT etat FROM tbl_confsys WHERE num_caisse = 1")
-        Dim etat2 As String = Sql("SELECT etat FROM tbl_confsys WHERE num_caisse = 2")
-        Dim pocketMax As Object = Sql("SELECT COALESCE(MAX(num_pocket), 0) FROM tbl_pocket")
-        Dim sectionMax As Object = Sql("SELECT COALESCE(MAX(num_autos), 0) FROM section_pocket")
+        Dim etat1 As String = Poste.Sql("SELECT etat FROM tbl_confsys WHERE num_caisse = 1")
+        Dim etat2 As String = Poste.Sql("SELECT etat FROM tbl_confsys WHERE num_caisse = 2")
+        Dim pocketMax As Object = Poste.Sql("SELECT COALESCE(MAX(num_pocket), 0) FROM tbl_pocket")
+        Dim sectionMax As Object = Poste.Sql("SELECT COALESCE(MAX(num_autos), 0) FROM section_pocket")
         ' The till is open at station 1, as stubs/till/till.sh open leaves it.
-        Sql("UPDATE tbl_confsys SET etat = INSERT(etat, 1, 1, 'O') WHERE num_caisse = 1")
+        Poste.Sql("UPDATE tbl_confsys SET etat = INSERT(etat, 1, 1, 'O') WHERE num_caisse = 1")
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
         Dim connexion As New Timer With {.Interval = 200}
         AddHandler connexion.Tick,
@@ -46,8 +31,8 @@ Public Class StartTests
         Try
             ecran.Show()
             Dim nump As Integer = CInt(Resto_pocket.LANMELIN0201.nump)
-            Assert.Equal("POCKET_" & (nump - 50), Sql("SELECT nom_pocket FROM tbl_pocket WHERE num_pocket = @p0", nump - 50))
-            Assert.Equal("O", Mid(Sql("SELECT etat FROM tbl_confsys WHERE num_caisse = 1"), nump, 1))
+            Assert.Equal("POCKET_" & (nump - 50), Poste.Sql("SELECT nom_pocket FROM tbl_pocket WHERE num_pocket = @p0", nump - 50))
+            Assert.Equal("O", Mid(Poste.Sql("SELECT etat FROM tbl_confsys WHERE num_caisse = 1"), nump, 1))
             Assert.Equal("Valider", Resto_pocket.ModConst_LNG.tableau_lng(29))
             Assert.Equal("cafe", ecran.cmdcarte(0).le_Text)
             Assert.Equal("carte", ecran.Feuille(0).Text)
@@ -57,9 +42,9 @@ Public Class StartTests
             ecran.conn.Close()
             ecran.Close()
             IO.File.WriteAllText(fichier, xml)
-            Sql("UPDATE tbl_confsys SET etat = IF(num_caisse = 1, @p0, @p1) WHERE num_caisse IN (1, 2)", etat1, etat2)
-            Sql("DELETE FROM tbl_pocket WHERE num_pocket > @p0", pocketMax)
-            Sql("DELETE FROM section_pocket WHERE num_autos > @p0", sectionMax)
+            Poste.Sql("UPDATE tbl_confsys SET etat = IF(num_caisse = 1, @p0, @p1) WHERE num_caisse IN (1, 2)", etat1, etat2)
+            Poste.Sql("DELETE FROM tbl_pocket WHERE num_pocket > @p0", pocketMax)
+            Poste.Sql("DELETE FROM section_pocket WHERE num_autos > @p0", sectionMax)
         End Try
     End Sub
 End Class
