@@ -26,7 +26,7 @@ namespace DalroNix
                 }
                 return item;
             }
-            catch (Exception ex)
+            catch (Exception ex) when (!(ex is HttpResponseException))
             {
                 Global.objDAL.AddLog("*** ERROR DalroNix.CaissesController.GetById *** " + ex.ToString());
                 return null;

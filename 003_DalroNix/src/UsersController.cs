@@ -27,7 +27,7 @@ namespace DalroNix
                 }
                 return item;
             }
-            catch (Exception ex)
+            catch (Exception ex) when (!(ex is HttpResponseException))
             {
                 Global.objDAL.AddLog("*** ERROR DalroNix.UsersController.GetById *** " + ex.ToString());
                 return null;

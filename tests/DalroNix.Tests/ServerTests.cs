@@ -60,6 +60,12 @@ namespace DalroNix.Tests
 
         public static T Get<T>(string url) { using (var wc = new WebClient()) return JsonConvert.DeserializeObject<T>(wc.DownloadString(url)); }
 
+        public static HttpStatusCode Status(string url)
+        {
+            try { using (var wc = new WebClient()) wc.DownloadString(url); return HttpStatusCode.OK; }
+            catch (WebException e) { return ((HttpWebResponse)e.Response).StatusCode; }
+        }
+
         public static string Post(string url, object o)
         {
             using (var wc = new WebClient())
@@ -110,7 +116,7 @@ namespace DalroNix.Tests
         {
             Assert.Contains(Db.Get<Category[]>(Api + "categories"), c => c.Id == 901 && c.Name == "TESTCAT");
             Assert.Equal("TESTCAT", Db.Get<Category>(Api + "categories/901").Name);
-            Assert.Null(Db.Get<Category>(Api + "categories/999999"));
+            Assert.Equal(HttpStatusCode.NotFound, Db.Status(Api + "categories/999999"));
         }
 
         [Fact]
@@ -120,7 +126,7 @@ namespace DalroNix.Tests
             Product p9001 = Db.Get<Product>(Api + "products/9001");
             Assert.Equal("TESTPROD", p9001.Name);
             Assert.Equal(new[] { 4.5m, 5m, 6m }, new[] { p9001.Price, p9001.Price2, p9001.Price3 });
-            Assert.Null(Db.Get<Product>(Api + "products/999999"));
+            Assert.Equal(HttpStatusCode.NotFound, Db.Status(Api + "products/999999"));
         }
 
         [Fact]
@@ -128,7 +134,7 @@ namespace DalroNix.Tests
         {
             Assert.Contains(Db.Get<IDName[]>(Api + "plans"), p => p.Id == 901);
             Assert.Equal("TESTPLAN", Db.Get<IDName>(Api + "plans/901").Name);
-            Assert.Null(Db.Get<IDName>(Api + "plans/999999"));
+            Assert.Equal(HttpStatusCode.NotFound, Db.Status(Api + "plans/999999"));
         }
 
         [Fact]
@@ -146,7 +152,7 @@ namespace DalroNix.Tests
         {
             Assert.Contains(Db.Get<IDName[]>(Api + "users"), u => u.Id == 901 && u.Name == "TESTUSER");
             Assert.Equal("TESTUSER", Db.Get<IDName>(Api + "users/901").Name);
-            Assert.Null(Db.Get<IDName>(Api + "users/999999"));
+            Assert.Equal(HttpStatusCode.NotFound, Db.Status(Api + "users/999999"));
 
             string login = Api + "users?username=TESTUSER&WS=60&CaisseID=3&password=";
             string till = Db.Value("SELECT etat FROM tbl_confsys WHERE num_caisse=3");
@@ -165,7 +171,7 @@ namespace DalroNix.Tests
             Caisse c3 = Db.Get<Caisse>(Api + "caisses/3");
             Assert.Equal("TESTCAISSE", c3.Name);
             Assert.Equal(2, c3.PriceLevel);
-            Assert.Null(Db.Get<Caisse>(Api + "caisses/999999"));
+            Assert.Equal(HttpStatusCode.NotFound, Db.Status(Api + "caisses/999999"));
         }
 
         [Fact]
