@@ -63,10 +63,10 @@ INSERT INTO tbl_occupation (num_table, etatocc, num_plan, etat_plan) VALUES (1, 
 
 -- Default keyboard with three articles on section 1, for the handheld and the data server.
 INSERT INTO tbl_lst_clavier (num_clavier, nom_clavier, etat_clavier) VALUES (1, 'PAR DEFAUT', 1);
-INSERT INTO corres_des (des_coresp, chp_des, prix_carte, prix_carte2, prix_carte3, chp_cat, tva1, tva2) VALUES
- (1, 'CAFE', 1.50, 1.50, 1.50, 1, 1, 1),
- (2, 'BIERE', 3.50, 3.50, 3.50, 1, 1, 1),
- (3, 'PLAT DU JOUR', 12.00, 12.00, 12.00, 1, 1, 1);
+INSERT INTO corres_des (des_coresp, chp_des, prix_carte, prix_carte2, prix_carte3, chp_cat, tva1, tva2, niveau_suite) VALUES
+ (1, 'CAFE', 1.50, 1.50, 1.50, 1, 1, 1, -1),
+ (2, 'BIERE', 3.50, 3.50, 3.50, 1, 1, 1, -1),
+ (3, 'PLAT DU JOUR', 12.00, 12.00, 12.00, 1, 1, 1, -1);
 INSERT INTO section_pocket (num_section, etat_section, num_clavier, nom_section) VALUES
  (1, 1, 1, 'CARTE'), (2, 1, 1, ''), (3, 1, 1, ''), (4, 1, 1, ''), (5, 1, 1, '');
 INSERT INTO tbl_clavier_pocket (num_article, num_clavier, chp_ref, chainage) VALUES (1, 1, 1, 0), (2, 1, 2, 0), (3, 1, 3, 0);

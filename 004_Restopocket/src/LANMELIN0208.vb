@@ -281,6 +281,8 @@ err_:
         ' This station, at position nump, is marked open on the new till.
         Mid$(confs.etat, nump, 1) = "O"
         Call UPDATE_CONFSYS(1 + b)
+        ' The copies that rensconf hands back follow the new till.
+        Call rensconf_or(c, c, b, c)
 
         Exit Sub
 err_:

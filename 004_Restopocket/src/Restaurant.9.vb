@@ -246,8 +246,10 @@ Errorhandler:
                 fse.DoFullScreen(False)
             End If
 
-            ' Application.Exit returns to this handler, so the dateserv read below still runs.
+            ' Application.Exit only asks the forms to close; Kill ends the process, as the
+            ' connection screen's exit does, so nothing below runs.
             Application.Exit()
+            System.Diagnostics.Process.GetCurrentProcess.Kill()
         End If
 
         fs = ""

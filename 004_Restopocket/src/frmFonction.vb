@@ -252,6 +252,9 @@ cmd_caisse_Click_Err:
 
     Private Sub btn_synchro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_synchro.Click
         CHARGEMENT_DES_TABLES()
+        ' The keys on screen are drawn again from the new rows, as a section tap does.
+        Call charglesarticles(numersection)
+        Call afichlesarticles(numersection)
 
         MsgBox("Synchronisation terminée")
     End Sub

@@ -450,8 +450,18 @@ Public Class NoteJobsTests
             READ_XML("defaut", "numc", numc)
             Assert.Equal("2", numc)
             Assert.Equal("F", Sql(etat & "2"))
+            ' The next bill goes to the new till.
+            par_paym = "O"
+            OuvreTable(41, 2D)
+            Quand(Of frmPayement)(Sub(f)
+                                      Clic(f, "cmdPayement_0")
+                                      Clic(f, "cmdValider")
+                                  End Sub)
+            Clic(Ecran.cmd_paiement)
+            Assert.Equal(2D, Nombre("SELECT chp_num FROM caisse_fichier_day"))
         Finally
             UPDATE_XML("defaut", "numc", "1")
+            numc_or = 1
             Sql("UPDATE tbl_confsys SET etat = INSERT(etat, " & nump & ", 1, 'O') WHERE num_caisse = 2")
             Sql("DELETE FROM tbl_confsys WHERE num_caisse = 3")
             Sql("UPDATE tbl_paragen SET simple = " & caisses.ToString & " WHERE num_para = 6")
@@ -474,6 +484,10 @@ Public Class NoteJobsTests
             Assert.True(vu)
             Assert.Single(lignes)
             Assert.Equal(2.2D, CDec(lignes(0)("prix_carte")))
+            ' The key on screen writes the new price at once.
+            OuvreTable(41)
+            Clic(Ecran.cmdcarte(0))
+            Assert.Equal(2.2D, Nombre("SELECT chp_pv FROM tbl_table WHERE chp_table = 41"))
         Finally
             Sql("UPDATE corres_des SET prix_carte = " & CDec(prix).ToString(Globalization.CultureInfo.InvariantCulture) & " WHERE des_coresp = 1")
         End Try
