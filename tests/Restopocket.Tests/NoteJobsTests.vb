@@ -430,6 +430,40 @@ Public Class NoteJobsTests
     End Sub
 
     <Fact>
+    Public Sub Till_stand_in_releases_a_sent_table_then_frees_it_once_paid()
+        Dim till = Process.Start(New ProcessStartInfo("bash", "../../../../../stubs/till/till.sh serve " & Base) With {.UseShellExecute = False, .WorkingDirectory = AppContext.BaseDirectory})
+        Dim etat = Function(attendu As String)
+                       For i = 1 To 50
+                           If Sql("SELECT etatocc FROM tbl_occupation WHERE num_table = 41").ToString() = attendu Then Exit For
+                           Threading.Thread.Sleep(200)
+                       Next
+                       Return Sql("SELECT etatocc FROM tbl_occupation WHERE num_table = 41").ToString()
+                   End Function
+        Try
+            OuvreTable(41, 2D)
+            Clic(Ecran.cdmRestau)
+            Assert.Equal("O...N", etat("O...N"))
+            Quand(Of frm_lst_table)(Sub(f)
+                                        Dim t = f.LV.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = "41")
+                                        t.Focused = True
+                                        t.Selected = True
+                                        Clic(f, "cmdValide")
+                                    End Sub)
+            Clic(Ecran.cmd_tbl_ouverte)
+            Assert.Equal("41", Ecran.lblTable.Text)
+            par_paym = "O"
+            Quand(Of frmPayement)(Sub(f)
+                                      Clic(f, "cmdPayement_0")
+                                      Clic(f, "cmdValider")
+                                  End Sub)
+            Clic(Ecran.cmd_paiement)
+            Assert.Equal("L....", etat("L...."))
+        Finally
+            till.Kill()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Change_till_asks_first_then_moves_the_station()
         Dim caisses = Sql("SELECT simple FROM tbl_paragen WHERE num_para = 6")
         Sql("INSERT INTO tbl_confsys (num_caisse, nomcaisse, lib, etat) VALUES (3, 'CAISSE 2', '0', REPEAT('F', 100))")
