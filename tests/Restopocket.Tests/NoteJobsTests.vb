@@ -433,11 +433,13 @@ Public Class NoteJobsTests
     Public Sub Till_stand_in_releases_a_sent_table_then_frees_it_once_paid()
         Dim till = Process.Start(New ProcessStartInfo("bash", "../../../../../stubs/till/till.sh serve " & Base) With {.UseShellExecute = False, .WorkingDirectory = AppContext.BaseDirectory})
         Dim etat = Function(attendu As String)
+                       Dim lu As String = ""
                        For i = 1 To 50
-                           If Sql("SELECT etatocc FROM tbl_occupation WHERE num_table = 41").ToString() = attendu Then Exit For
+                           lu = Sql("SELECT etatocc FROM tbl_occupation WHERE num_table = 41").ToString()
+                           If lu = attendu Then Exit For
                            Threading.Thread.Sleep(200)
                        Next
-                       Return Sql("SELECT etatocc FROM tbl_occupation WHERE num_table = 41").ToString()
+                       Return lu
                    End Function
         Try
             OuvreTable(41, 2D)
