@@ -453,6 +453,7 @@ Public Class NoteJobsTests
                                     End Sub)
             Clic(Ecran.cmd_tbl_ouverte)
             Assert.Equal("41", Ecran.lblTable.Text)
+            Clic(Ecran.cmd_asuivre)
             par_paym = "O"
             Quand(Of frmPayement)(Sub(f)
                                       Clic(f, "cmdPayement_0")
@@ -460,6 +461,10 @@ Public Class NoteJobsTests
                                   End Sub)
             Clic(Ecran.cmd_paiement)
             Assert.Equal("L....", etat("L...."))
+            ' The freed table's next note starts again at course 1.
+            OuvreTable(41)
+            Clic(Ecran.cmd_asuivre)
+            Assert.Equal({"A SUIVRE (1) "}, Ecran.LV.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
         Finally
             till.Kill()
         End Try
