@@ -116,9 +116,9 @@ namespace CalviRel
                 decimal reste = TotalTicket(h) - regl.Sum();
                 if (reste < 0)
                 {
-                    // change, given back in regulation 1
-                    regl[1] += reste;
-                    AjoutReglement(devise, 1, signe * reste, taux, h, 1);
+                    // change, given back in cash
+                    regl[Constants.CS_ESPECES] += reste;
+                    AjoutReglement(devise, Constants.CS_ESPECES, signe * reste, taux, h, 1);
                 }
                 Exec("UPDATE tbl_caisse_detaille SET etat_ticket=1 WHERE num_ticket=@h AND etat_ticket=0 AND chp_date=@d", "@h", h, "@d", date);
 
