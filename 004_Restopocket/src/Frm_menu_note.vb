@@ -884,7 +884,8 @@ errorhandler:
             End If
         End If
 
-        ' The level index is not reset, so the new menu opens on the level that was shown before.
+        ' The level index is reset, so the new menu opens on its first level.
+        Me.cs_menu_actual_niveau_index = 0
         Me.cs_lbl_des_coresp_menu = Val(Me.lst_menu_note.SelectedValue.ToString)
         Call load_un_menu()
 
