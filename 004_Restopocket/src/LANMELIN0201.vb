@@ -422,7 +422,7 @@ GestError:
 #End Region
 
 #Region "CALCUL_UNE_TVA"
-    Public Sub CALCUL_UNE_TVA(ByVal xi_montant_ttc, ByVal xi_taux_tva, ByVal xo_montant_tva, ByVal xo_montant_ht)
+    Public Sub CALCUL_UNE_TVA(ByVal xi_montant_ttc, ByVal xi_taux_tva, ByRef xo_montant_tva, ByRef xo_montant_ht)
 
         On Error GoTo GestError
 
@@ -598,7 +598,8 @@ GestError:
 
         If Val(_req) = 0 Then
             Call READ_PARAGEN(6)
-            entreprise = Val(CStr(param.ent1)) + 1
+            param.ent1 = Val(CStr(param.ent1)) + 1
+            entreprise = param.ent1
             Call UPDATE_PARAGEN(6)
             Call UPDATE_XML("defaut", "etat_ouverture", 1)
         End If
@@ -2174,7 +2175,7 @@ GestError:
         i = 1
 
         With Restaurant
-            Dim dR_s() As DataRow = _DataSet_gen.Tables("tbl_clavier_pocket").Select(totag)
+            Dim dR_s() As DataRow = _DataSet_gen.Tables("section_pocket").Select(totag)
             For Each dR In dR_s
                 ' Entries not reached keep the name of an earlier suite.
                 section(i) = Trim(dR("nom_section"))
