@@ -137,13 +137,6 @@ Module LANMELIN0206
             End If
         End If
 
-        ' The articles are redrawn only when the final level differs from the level saved on
-        ' entry, so their prices match the new level.
-        If sauv_ancnivop <> ANCNIVOP Then
-            Call afichlesarticles(NUMERSECTION)
-        End If
-
-
         If xi_etat_active = 2 Then
             If mode_metier = 1 Then
                 Restaurant.cmdOcc.Text = Left(tableau_lng(202), 3)
@@ -162,6 +155,12 @@ Module LANMELIN0206
                 Restaurant.cmdOcc.Text = Left(tableau_lng(21), 3)
                 Restaurant.cmdOcc.BackColor = Drawing.Color.Orange
             End If
+        End If
+
+        ' The articles are redrawn only when the final level differs from the level saved on
+        ' entry, so their prices match the new level.
+        If sauv_ancnivop <> ANCNIVOP Then
+            Call afichlesarticles(NUMERSECTION)
         End If
 
     End Sub
