@@ -420,8 +420,8 @@ err_:
         Call READ_CONFSYS(1)
         conf = confs.etat
 
-        ' Unlike cont_ouvre_poste there is no Exit For, so the loop carries on after
-        ' Application.Exit returns.
+        ' As in cont_ouvre_poste, Exit For stops the loop because Application.Exit
+        ' returns.
         For i = 1 To nbposte_cpt
 
             If i <> nump Then
@@ -430,6 +430,7 @@ err_:
                     MsgBox(tableau_lng(240), 48)
                     If Val(cacher_bar_des_taches) = "1" Then fse.DoFullScreen(False)
                     Application.Exit()
+                    Exit For
 
                 End If
             End If
