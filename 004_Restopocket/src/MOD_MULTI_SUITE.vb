@@ -167,7 +167,7 @@ Module MOD_MULTI_SUITE
         ex_comm.Connection = Restaurant.conn
 
         count_suite = Val(ex_comm.ExecuteScalar.ToString)
-        If count_suite = 0 Then
+        If count_suite = 0 And asuivre_old <> 0 Then
             '' suppression de la ligne a suivre
 
             requetsql = ""

@@ -33,6 +33,17 @@ Public Class OrderRulesTests
             Poste.Choisir(p.Ecran.LV, 1)
             p.Ecran.cmd_ann_der_ln.PerformClick()
             Assert.Equal("0,0,1 / 1", Poste.Sql(Cours))
+            ' The direct course has no row to remove: once its last line goes to course 1, the
+            ' courses keep their numbers.
+            For i As Integer = 1 To 2
+                Poste.Choisir(p.Ecran.LV, CStr(Poste.Sql("SELECT MIN(chp_num) FROM tbl_table WHERE chp_table = 91 AND asuivre = 0")))
+                p.Ensuite("frm_niveau_suite", Sub(f)
+                                                  Poste.Choisir(DirectCast(f, frm_niveau_suite).LV, 1)
+                                                  DirectCast(f, frm_niveau_suite).cmdAnnuler.PerformClick()
+                                              End Sub)
+                p.Ecran.cmd_niveau.PerformClick()
+            Next
+            Assert.Equal("1,1,1 / 1", Poste.Sql(Cours))
         End Using
     End Sub
 
