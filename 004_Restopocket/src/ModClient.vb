@@ -108,7 +108,7 @@ Err_Client:
         Dim Mois As String
         Dim Jour As String
 
-        Annee = Right$(dateserv, 4)    'prendre 4 caracteres a droite de la date = l'année
+        Annee = Right$(datfichiers, 4)    'prendre 4 caracteres a droite de la date = l'année
         Mois = Left$(Right$(datfichiers, 7), 2)   'prendre 7 caracteres a droite puis 2 a gauche = le mois
         Jour = Left$(Right$(datfichiers, 10), 2)  'prendre 10 caracteres a droite puis 2 a gauche = le jour
 
