@@ -77,8 +77,8 @@ Module ModGest_Art
         sql = sql & " AND etat_section like 1 "
         ex_comm.CommandText = sql
         ex_comm.Connection = Restaurant.conn
-        ' Integer division drops a partial page: 12 active sections give 2 pages, and 4 give 0.
-        nbpage = Val(ex_comm.ExecuteScalar.ToString) \ 5
+        ' A partly filled page still counts: 12 active sections give 3 pages, and 4 give 1.
+        nbpage = (Val(ex_comm.ExecuteScalar.ToString) + 4) \ 5
         Exit Sub
 
 ' A reponse_err of 1 retries the failing statement and 2 skips it; any other value leaves the sub.
@@ -167,7 +167,7 @@ Sub_Error:
         sql = sql & " AND etat_section like 1 "
         ex_comm.CommandText = sql
         ex_comm.Connection = Restaurant.conn
-        nbpage_CACHE = Val(ex_comm.ExecuteScalar.ToString) \ 5
+        nbpage_CACHE = (Val(ex_comm.ExecuteScalar.ToString) + 4) \ 5
 
         Exit Sub
 
