@@ -183,10 +183,12 @@ Module Mod_Devises
         dtAdapterq.Fill(dtSetq, "tbl_les_reglement")
 
         i = dtSetq.Tables("tbl_les_reglement").Rows.Count
+        For Each i_row In dtSetq.Tables("tbl_les_reglement").Rows
+            If CInt(i_row("num_regl").ToString) > i Then i = CInt(i_row("num_regl").ToString)
+        Next
 
-        ' The array is sized by row count but indexed by num_regl, so every num_regl must lie
-        ' between 0 and the row count. With 5 rows, slots 0 to 5 exist and a num_regl of 7 raises
-        ' an error. Slots with no matching row keep default values. ReDim without Preserve
+        ' The array is indexed by num_regl, so it is sized by the larger of the row count and the
+        ' largest num_regl. Slots with no matching row keep default values. ReDim without Preserve
         ' discards the previous table.
         ReDim les_reglements(i)
 
@@ -247,9 +249,12 @@ GestionErreur:
         dtAdapterq.Fill(dtSetq, "tbl_plan")
 
         i = dtSetq.Tables("tbl_plan").Rows.Count
+        For Each i_row In dtSetq.Tables("tbl_plan").Rows
+            If CInt(i_row("num_plan").ToString) > i Then i = CInt(i_row("num_plan").ToString)
+        Next
 
-        ' Same rule as the payment table: num_plan must lie between 0 and the row count. The ORDER
-        ' BY does not decide placement, because each row lands at the index equal to its own
+        ' Sized as the payment table, by the larger of the row count and the largest num_plan. The
+        ' ORDER BY does not decide placement, because each row lands at the index equal to its own
         ' num_plan.
         ReDim config_plan_de_salle(i)
 
