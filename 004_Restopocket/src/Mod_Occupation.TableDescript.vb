@@ -210,14 +210,19 @@ Erreur:
             Call confirm(CStr(lachaine), la_reponse)
             If la_reponse = "O" Then
                 requette = ""
-                ' There is no WHERE clause, so every row of tbl_table_descript and, next, of
-                ' tbl_table is moved to the date in :ladate, which is still bound from the count
-                ' above.
+                ' The leftover rows of this store in tbl_table_descript and, next, in tbl_table
+                ' are moved to the date in :ladate, which is still bound from the count above.
                 requette = requette & " UPDATE tbl_table_descript SET chp_date = :ladate "
+                requette = requette & " WHERE  "
+                requette = requette & " chp_date NOT LIKE :ladate   AND "
+                requette = requette & " num_magasin LIKE :magasin  "
                 ex_comm.CommandText = requette
                 ex_comm.ExecuteNonQuery()
                 requette = ""
                 requette = requette & " UPDATE tbl_table SET chp_date = :ladate "
+                requette = requette & " WHERE  "
+                requette = requette & " chp_date NOT LIKE :ladate   AND "
+                requette = requette & " num_magasin LIKE :magasin  "
                 ex_comm.CommandText = requette
                 ex_comm.ExecuteNonQuery()
             ElseIf la_reponse = "N" Then
