@@ -187,8 +187,8 @@ Partial Module Mod_Occupation
 
         Ex_requette_sql = ""
         ' The new number is the highest chp_primary for this date, shop and post. It is this note
-        ' only while the post inserts one note at a time. The filter uses the module's
-        ' num_magasin, so the row is found only when that equals ne.num_magasin.
+        ' only while the post inserts one note at a time. The filter uses ne.num_magasin, the
+        ' shop the note was inserted with.
         Ex_requette_sql = Ex_requette_sql & "SELECT max(chp_primary) AS numero_NE FROM ne_fichier_day WHERE"
         Ex_requette_sql = Ex_requette_sql & " chp_date LIKE :p_date"
         Ex_requette_sql = Ex_requette_sql & " AND num_magasin LIKE :p_magasin"
@@ -196,7 +196,7 @@ Partial Module Mod_Occupation
         ex_comm.CommandText = Ex_requette_sql
         ex_comm.Connection = Restaurant.conn
         AjouterParametre("p_date", date_ne)
-        AjouterParametre("p_magasin", CStr(num_magasin))
+        AjouterParametre("p_magasin", CStr(ne.num_magasin))
         AjouterParametre("p_nposte", CStr(ne.nposte))
         ' If no row matches, max returns NULL and numero_NE becomes an empty string.
         numero_NE = ex_comm.ExecuteScalar().ToString()
