@@ -270,6 +270,7 @@ gestion_error:
 		'ADO version02.02
 		nl_comprise = ""
 		nl_comprise = nl_comprise + " SELECT chp_primary , chp_etat_corr FROM ne_fichier_day WHERE "
+		nl_comprise = nl_comprise + " chp_date = '" & Echappe_SQL(ldate2) & "' AND "
 		nl_comprise = nl_comprise + " chp_primary = '" & Echappe_SQL(numero_NE) & "' AND "
 		nl_comprise = nl_comprise + " num_magasin = '" & num_magasin & "' "
 
@@ -299,7 +300,7 @@ gestion_error:
 		requete = requete + " chp_ref_prim = '" + Echappe_SQL(numero_NE) + "'                , "
 		requete = requete + " chp_ref = '" + CStr(nl.ref) + "'                        , "
 		requete = requete + " chp_unite = '" + CStr(nl.unite) + "'                    , "
-		requete = requete + " chp_qt = '" & qt_cor & "'                          , "
+		requete = requete + " chp_qt = '" & Replace(qt_cor, la_virgule, le_point) & "'                          , "
 		requete = requete + " chp_prix = '" & tp_prix & "'                       , "
 		requete = requete + " chp_Tprix = '" & mt_prix & "'                   , "
 		requete = requete + " chp_supl = '" + CStr(nl.supl) + "'                      , "
