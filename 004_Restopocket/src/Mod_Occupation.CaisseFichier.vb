@@ -16,7 +16,7 @@ Partial Module Mod_Occupation
         FormattageDate(la_DATE_FORMAT)
 
         SQL = ""
-        SQL = SQL & " SELECT * , nl_fichier.p_achat  AS LE_P_ACHAT, nl_fichier.pamp AS LE_PAMP FROM nl_fichier_day, corres_des WHERE "
+        SQL = SQL & " SELECT * , nl_fichier_day.p_achat  AS LE_P_ACHAT, nl_fichier_day.pamp AS LE_PAMP FROM nl_fichier_day, corres_des WHERE "
         ' Val keeps only the leading number, so "007" becomes 7 and text with no leading digits
         ' becomes 0.
         SQL = SQL & " chp_ref_prim = '" & Val(numero_NE) & "'"
