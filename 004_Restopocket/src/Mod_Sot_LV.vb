@@ -65,8 +65,10 @@ Module Mod_Sot_LV
                             Item.Text = "&" & _
                                 InvNumber(Format(-CDbl(Item.Text), Text))
                         End If
-                    Else
-                        ' Non-numeric text is blanked, so all such rows compare equal to each
+                    ElseIf DataType = ListDataType.ldtDateTime AndAlso IsDate(Item.Text) Then
+                        Item.Text = Format(CDate(Item.Text), "yyyyMMddHHmmss")
+                    ElseIf DataType <> ListDataType.ldtString Then
+                        ' Other non-numeric text is blanked, so all such rows compare equal to each
                         ' other.
                         Item.Text = ""
                     End If
@@ -87,12 +89,20 @@ Module Mod_Sot_LV
                             SubItem.Text = "&" & _
                                 InvNumber(Format(-CDbl(SubItem.Text), Text))
                         End If
-                    Else
+                    ElseIf DataType = ListDataType.ldtDateTime AndAlso IsDate(SubItem.Text) Then
+                        SubItem.Text = Format(CDate(SubItem.Text), "yyyyMMddHHmmss")
+                    ElseIf DataType <> ListDataType.ldtString Then
                         SubItem.Text = ""
                     End If
                     SubItem = Nothing
                 Next
             End If
+            ' The rows are sorted where they stand, so no selection event is raised, and the focus
+            ' stays on the row it was on.
+            Dim Focus As ListViewItem = .FocusedItem
+            .ListViewItemSorter = New Comparateur With {.Colonne = Index - 1, .Sens = If(Ascending, 1, -1), .Texte = (DataType = ListDataType.ldtString)}
+            .ListViewItemSorter = Nothing
+            If Focus IsNot Nothing Then Focus.Focused = True
             ItemsCollection = Nothing
 
             Restaurer = True
@@ -123,6 +133,23 @@ Module Mod_Sot_LV
             .EndUpdate()
         End With
     End Sub
+
+    ''' <summary>
+    ''' Compares two rows by the text of column Colonne: text in the current culture, padded
+    ''' numbers and dates by character code. Sens is 1 for ascending and -1 for descending.
+    ''' </summary>
+    Private Class Comparateur
+        Implements IComparer
+        Public Colonne As Integer
+        Public Sens As Integer
+        Public Texte As Boolean
+
+        Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+            Dim a As String = CType(x, ListViewItem).SubItems(Colonne).Text
+            Dim b As String = CType(y, ListViewItem).SubItems(Colonne).Text
+            Return Sens * If(Texte, String.Compare(a, b), String.CompareOrdinal(a, b))
+        End Function
+    End Class
 
     ''' <summary>
     ''' Each digit d becomes 9 - d, so larger magnitudes order first. For -3: 3 formats as
