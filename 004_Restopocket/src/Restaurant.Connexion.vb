@@ -138,12 +138,11 @@ erreur_connexion:
 
 
         ' A different id means a new session was opened, so the old server session is ended.
-        If ancien_IID <> la_connection_id Then
+        If ancien_IID <> "" AndAlso ancien_IID <> la_connection_id Then
 
             str_com_db_id = "kill " & ancien_IID
             ex_comm.CommandText = str_com_db_id
             ex_comm.ExecuteNonQuery()
-            la_connection_id = ancien_IID
         End If
 
     End Sub
