@@ -98,9 +98,8 @@ Partial Public Class Restaurant
         My.Forms.frm_splash.Show()
         Application.DoEvents()
         If conn.State <> ConnectionState.Open Then
-            ' A failure while connecting jumps to non_open and loading carries on. From here on,
-            ' errors no longer go to Erreur.
-            On Error GoTo non_open
+            ' A failure while connecting goes to Erreur like any other error of the load.
+            On Error GoTo Erreur
             ArrancarConexion()
         End If
 non_open:
@@ -122,18 +121,19 @@ non_open:
             ex_comm.ExecuteNonQuery()
 
             ligne_sql = ""
-            ligne_sql = ligne_sql + " SELECT MAX(num_pocket) FROM tbl_pocket"
+            ligne_sql = ligne_sql + " SELECT LAST_INSERT_ID()"
 
             ex_comm.CommandText = ligne_sql
             ex_comm.Connection = conn
 
-            ' The highest num_pocket is taken as this device's number, so this read must follow
-            ' the insert above.
+            ' The num_pocket generated on this connection is taken as this device's number, so
+            ' this read must follow the insert above.
             i = (ex_comm.ExecuteScalar).ToString
 
             ligne_sql = ""
             ligne_sql = ligne_sql + " UPDATE tbl_pocket SET "
             ligne_sql = ligne_sql + "  nom_pocket = 'POCKET_" & i & "' "
+            ligne_sql = ligne_sql + " WHERE num_pocket = " & i & " "
             ex_comm.CommandText = ligne_sql
             ex_comm.ExecuteNonQuery()
 

@@ -13,6 +13,8 @@ Public Class StartTests
         Dim etat2 As String = Poste.Sql("SELECT etat FROM tbl_confsys WHERE num_caisse = 2")
         Dim pocketMax As Object = Poste.Sql("SELECT COALESCE(MAX(num_pocket), 0) FROM tbl_pocket")
         Dim sectionMax As Object = Poste.Sql("SELECT COALESCE(MAX(num_autos), 0) FROM section_pocket")
+        ' Another handheld registered before this one keeps its name.
+        Poste.Sql("INSERT INTO tbl_pocket (nom_pocket) VALUES ('POCKET_AUTRE')")
         ' The till is open at station 1, as stubs/till/till.sh open leaves it.
         Poste.Sql("UPDATE tbl_confsys SET etat = INSERT(etat, 1, 1, 'O') WHERE num_caisse = 1")
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
@@ -33,6 +35,7 @@ Public Class StartTests
             Dim nump As Integer = CInt(Resto_pocket.LANMELIN0201.nump)
             Assert.Equal("POCKET_" & (nump - 50), Poste.Sql("SELECT nom_pocket FROM tbl_pocket WHERE num_pocket = @p0", nump - 50))
             Assert.Equal("O", Mid(Poste.Sql("SELECT etat FROM tbl_confsys WHERE num_caisse = 1"), nump, 1))
+            Assert.Equal(1L, Poste.Sql("SELECT COUNT(*) FROM tbl_pocket WHERE nom_pocket = 'POCKET_AUTRE'"))
             Assert.Equal("Valider", Resto_pocket.ModConst_LNG.tableau_lng(29))
             Assert.Equal("cafe", ecran.cmdcarte(0).le_Text)
             Assert.Equal("carte", ecran.Feuille(0).Text)
