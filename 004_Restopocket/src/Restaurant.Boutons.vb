@@ -395,7 +395,7 @@ Partial Public Class Restaurant
 
             Call fermetblrst_TEMP()
 
-            chifr = 0
+            chifr = ""
 
             ligaffiche = 0
 
@@ -413,7 +413,7 @@ Partial Public Class Restaurant
 
             Call INSERT_COMMANDE_POCKET(nbliGnote, totalnote, numeroserveur, chifr, 2, vemp, nump, 0)
 
-            chifr = 0
+            chifr = ""
             ligaffiche = 0
             panel_info.Visible = False
         End If

@@ -320,6 +320,8 @@ Public Class OrderJobsTests
                                       End Sub)
             p.Ecran.cmd_123.PerformClick()
             p.Ecran.cmd_la_suite.PerformClick()
+            ' A second press sends nothing more: the number was used.
+            p.Ecran.cmd_la_suite.PerformClick()
             Assert.Equal("2 91 6.00 1 1", Commandes())
             Assert.Equal(0, p.Ecran.LV.Items.Count)
         End Using
