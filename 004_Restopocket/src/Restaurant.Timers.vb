@@ -240,6 +240,7 @@ Errorhandler:
         Next
 
         If j = 0 Then
+            Timer2.Enabled = False
             MessageBox.Show("Le pocket doit se fermer, car il n'y a plus de postes ouverts", "BelteMex", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
 
             If Val(cacher_bar_des_taches) = "1" Then
@@ -270,6 +271,7 @@ Errorhandler:
         reader.Close()
 
 Errorhandler:
+        If reader IsNot Nothing Then reader.Close()
 
     End Sub
 
