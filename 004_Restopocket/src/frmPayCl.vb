@@ -117,7 +117,7 @@ L0:
         If Val(numtabl) Then READ_OCCUPATION(Val(numtabl))
 
         'retirer le highlight
-        If LV.Items.Count Then LV.Items.Item(LV.FocusedItem.Index).Selected = False
+        If LV.Items.Count AndAlso LV.FocusedItem IsNot Nothing Then LV.Items.Item(LV.FocusedItem.Index).Selected = False
         Exit Sub
 L0:
         Err.Source = "frmPayCl.Form"
