@@ -114,7 +114,7 @@ err_cmdAbandon_Click:
 			' With no amount keyed, the whole remainder is paid with this method. Because mtsaisie
 			' is then cleared, the Val(mtsaisie) <> 0 block below is skipped and the payment is
 			' recorded only once.
-			If Strings.Left(Index_reglement, 4) = "paym" And Val(mtsaisie) = 0 Then
+			If Strings.Left(Index_reglement, 4) = "paym" And Val(Replace(mtsaisie, la_virgule, ".")) = 0 Then
 				mtsaisie = reste
 				index = Val(Strings.Right(Index_reglement, 2))
 				' Methods 8, 9 and 11 accept only the full bill, and only when character 18 of
@@ -158,7 +158,7 @@ err_cmdAbandon_Click:
 					lblMtSaisie.Text = mtsaisie
 				End If
 			End If
-			If Strings.Left(Index_reglement, 4) = "paym" And Val(mtsaisie) <> 0 Then
+			If Strings.Left(Index_reglement, 4) = "paym" And Val(Replace(mtsaisie, la_virgule, ".")) <> 0 Then
 				index = Val(Strings.Right(Index_reglement, 2))
 				If (index = 8 Or index = 9 Or index = 11) And totnote <> CDec(mtsaisie) Then
 					Beep()
@@ -623,7 +623,7 @@ err_Form:
 
 		' CL clears the entry only when a non-zero amount is keyed and something is still owed.
 		If fonction_calc = "CL" And reste > 0 Then
-			If Val(mtsaisie) <> 0 Then
+			If Val(Replace(mtsaisie, la_virgule, ".")) <> 0 Then
 				saisie_decim = 0
 				mtsaisie = 0
 				lendecimal = 0

@@ -239,13 +239,18 @@ Public Class NoteJobsTests
         Assert.Equal(0D, Nombre("SELECT COUNT(*) FROM ne_fichier_day WHERE chp_table = 41"))
 
         Dim reste As String = ""
+        Dim resteApres As String = ""
         Quand(Of frmPayement)(Sub(f)
                                   reste = f.lblReste.Text
+                                  ' An amount below one unit pays only itself.
+                                  Tape(f, "0,5") : Clic(f, "cmdPayement_1")
+                                  resteApres = f.lblReste.Text
                                   Tape(f, "2") : Clic(f, "cmdPayement_1")
                                   Clic(f, "cmdAbandon")
                               End Sub)
         Clic(Ecran.cmd_paiement)
         Assert.Equal("2,50", reste)
+        Assert.Equal("2,00", resteApres)
         Assert.Equal(1D, Nombre("SELECT COUNT(*) FROM tbl_caisse_detaille WHERE num_ticket = " & cle))
     End Sub
 
