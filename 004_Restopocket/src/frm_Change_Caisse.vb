@@ -19,6 +19,11 @@ Public Class frm_Change_Caisse
         On Error GoTo bug
         Dim rep, ligne As String
 
+        If Val(numcnouv) = 0 Then
+            Me.Close()
+            Exit Sub
+        End If
+
         ' Unless caisseDovi is 1, any answer other than "O" closes the form without switching.
         If caisseDovi <> 1 Then
             rep = "N"
