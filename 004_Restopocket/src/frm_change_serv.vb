@@ -278,6 +278,7 @@ Sub_Err:
             ' Preselects the first entry. Val turns a value without leading digits into 0.
             nserv = Val(cmb_Serv.SelectedValue)
             lblNouvNb.Text = nserv
+            entree_combo = 1
         End If
         Exit Sub
 
