@@ -109,8 +109,8 @@ GestErr:
             ' The elapsed minutes become hh:mm, so 135 minutes gives 02:15.
             cMinute = temps_immobil Mod 60
             cHeure = temps_immobil \ 60
-            If Len(cMinute) = 1 Then cMinute = "0" & cMinute
-            If Len(cHeure) = 1 Then cHeure = "0" & cHeure
+            If Len(CStr(cMinute)) = 1 Then cMinute = "0" & cMinute
+            If Len(CStr(cHeure)) = 1 Then cHeure = "0" & cHeure
             temps_immobil = cHeure & ":" & cMinute
             info.Text = ""
             ' Sub-item 1 holds the table number, which cmdValide_Click reads back; the item text
@@ -139,8 +139,8 @@ GestErr:
             cMinute = temps_immobil Mod 60
             cHeure = temps_immobil \ 60
 
-            If Len(cMinute) = 1 Then cMinute = "0" & cMinute
-            If Len(cHeure) = 1 Then cHeure = "0" & cHeure
+            If Len(CStr(cMinute)) = 1 Then cMinute = "0" & cMinute
+            If Len(CStr(cHeure)) = 1 Then cHeure = "0" & cHeure
 
             temps_immobil = cHeure & ":" & cMinute
 
@@ -304,7 +304,7 @@ GestErr:
             Dim etat_table As Object = Strings.Left(occ.etatocc, 2)
             Dim etat_tbl As String = Strings.Left(occ.etatocc, 1)
 
-            If etat_table = "A" Then
+            If Mid(etat_table, 2, 1) = "A" Then
                 Beep()
                 Exit Sub
             End If
