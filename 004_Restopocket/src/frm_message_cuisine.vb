@@ -107,12 +107,12 @@ Public Class frm_message_cuisine
             ex_comm.CommandText = tampon
             ex_comm.ExecuteNonQuery()
 
-            ' Taking MAX(des_coresp) as the new article's number holds only if no other insert
-            ' into corres_des lands between these two statements.
-            tampon = " SELECT max(des_coresp) as MAX_NUM_ART FROM corres_des      "
+            ' LAST_INSERT_ID is read on the connection that ran the insert, so it gives this
+            ' insert's des_coresp whatever other terminals insert meanwhile.
+            tampon = " SELECT LAST_INSERT_ID() as MAX_NUM_ART      "
             ex_comm.CommandText = tampon
-            ex_comm.Connection = Restaurant.conn
             num_ln = ex_comm.ExecuteScalar().ToString
+            ex_comm.Connection = Restaurant.conn
             ' Storing the number in parameter 142 makes later calls skip the creation branch.
             the_parametres.parametre = num_ln
             Call UPDATE_PARAMETERS(142)
