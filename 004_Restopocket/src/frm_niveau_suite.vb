@@ -80,9 +80,9 @@ Public Class frm_niveau_suite
     Private Sub LV_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LV.SelectedIndexChanged
         If LV.Items.Count > 0 Then
             If LV.SelectedIndices.Count > 0 Then
-                ' Stores the row index, not the level: with levels 2 and 5, picking the row for 5
-                ' gives 2. Left at 0 (DIRECT) if nothing is picked.
-                niveau_courant = LV.FocusedItem.Index
+                ' Stores the level number held in the item text, not the row index.
+                ' Left at 0 (DIRECT) if nothing is picked.
+                niveau_courant = CInt(Val(LV.FocusedItem.Text))
                 ' Deselecting fires this event again, but with no selection the check above skips
                 ' it.
                 LV.FocusedItem.Selected = False
