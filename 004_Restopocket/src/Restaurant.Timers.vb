@@ -268,8 +268,7 @@ Errorhandler:
 
         Application.DoEvents()
 
-        reader.Close()
-
+        ' The reader is closed at Errorhandler, which the tick reaches whether it failed or not.
 Errorhandler:
         If reader IsNot Nothing Then reader.Close()
 
