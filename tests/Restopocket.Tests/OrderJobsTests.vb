@@ -283,12 +283,7 @@ Public Class OrderJobsTests
             Poste.Tap(p.Cle(4))
             p.Ecran.cmd_asuivre.PerformClick()
             Poste.Tap(p.Cle(4))
-            Poste.Choisir(p.Ecran.LV, p.Ecran.LV.Items(3).Text)
-            p.Ensuite("frm_niveau_suite", Sub(f)
-                                              Poste.Choisir(DirectCast(f, frm_niveau_suite).LV, 1)
-                                              DirectCast(f, frm_niveau_suite).cmdAnnuler.PerformClick()
-                                          End Sub)
-            p.Ecran.cmd_niveau.PerformClick()
+            p.ChangeDeCours(p.Ecran.LV.Items(3).Text, 1)
             Assert.Equal("ENTREE 1.000 6.00 1 1 1, ENTREE 1.000 6.00 1 1 1", Poste.Sql(Lignes, 91))
             Assert.Equal("1", Poste.Sql("SELECT GROUP_CONCAT(asuivre) FROM tbl_asuivre WHERE chp_table = 91"))
         End Using

@@ -21,12 +21,7 @@ Public Class OrderRulesTests
     Public Sub Emptied_course_goes_and_the_later_ones_move_down()
         Using p As New Poste()
             TroisCours(p)
-            Poste.Choisir(p.Ecran.LV, CStr(Poste.Sql("SELECT chp_num FROM tbl_table WHERE chp_table = 91 AND asuivre = 2")))
-            p.Ensuite("frm_niveau_suite", Sub(f)
-                                              Poste.Choisir(DirectCast(f, frm_niveau_suite).LV, 0)
-                                              DirectCast(f, frm_niveau_suite).cmdAnnuler.PerformClick()
-                                          End Sub)
-            p.Ecran.cmd_niveau.PerformClick()
+            p.ChangeDeCours(CStr(Poste.Sql("SELECT chp_num FROM tbl_table WHERE chp_table = 91 AND asuivre = 2")), 0)
             Assert.Equal("1,0,2 / 1,2", Poste.Sql(Cours))
             ' X on the row of course 1 (after the direct line) removes it: its line goes direct and
             ' course 2 becomes 1.
@@ -36,12 +31,7 @@ Public Class OrderRulesTests
             ' The direct course has no row to remove: once its last line goes to course 1, the
             ' courses keep their numbers.
             For i As Integer = 1 To 2
-                Poste.Choisir(p.Ecran.LV, CStr(Poste.Sql("SELECT MIN(chp_num) FROM tbl_table WHERE chp_table = 91 AND asuivre = 0")))
-                p.Ensuite("frm_niveau_suite", Sub(f)
-                                                  Poste.Choisir(DirectCast(f, frm_niveau_suite).LV, 1)
-                                                  DirectCast(f, frm_niveau_suite).cmdAnnuler.PerformClick()
-                                              End Sub)
-                p.Ecran.cmd_niveau.PerformClick()
+                p.ChangeDeCours(CStr(Poste.Sql("SELECT MIN(chp_num) FROM tbl_table WHERE chp_table = 91 AND asuivre = 0")), 1)
             Next
             Assert.Equal("1,1,1 / 1", Poste.Sql(Cours))
         End Using

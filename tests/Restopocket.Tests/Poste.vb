@@ -171,6 +171,16 @@ Friend NotInheritable Class Poste
         Throw New ArgumentException(texte)
     End Sub
 
+    ''' <summary>Moves order line texte (chp_num) with the level key to the course on row rang.</summary>
+    Friend Sub ChangeDeCours(ByVal texte As String, ByVal rang As Integer)
+        Choisir(Ecran.LV, texte)
+        Ensuite("frm_niveau_suite", Sub(f)
+                                        Choisir(DirectCast(f, frm_niveau_suite).LV, rang)
+                                        DirectCast(f, frm_niveau_suite).cmdAnnuler.PerformClick()
+                                    End Sub)
+        Ecran.cmd_niveau.PerformClick()
+    End Sub
+
     ''' <summary>Opens free table n from BAR/REST, typing its number as a waiter does.</summary>
     Friend Sub Ouvre(ByVal n As Integer)
         Ensuite("frmChgRestau", Sub(f)
