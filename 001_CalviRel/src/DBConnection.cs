@@ -38,8 +38,8 @@ namespace CalviRel
                 port = clsXML.READ_XML("db","port_tcp");
                 if(port == "")port = "3306";
                 // Argument order differs from position: {4} is the port, placed after the server;
-                // uid and pwd are fixed values rather than read from the file.
-                String strConnectionString = String.Format("server={0};Port={4};uid={1};pwd={2};database={3}", server, "root", "", dbname,port);
+                // uid and pwd are the account set in the file.
+                String strConnectionString = String.Format("server={0};Port={4};uid={1};pwd={2};database={3}", server, clsXML.READ_XML("db","utilisateur"), clsXML.READ_XML("db","mot_de_passe"), dbname,port);
                 
                 return strConnectionString;
             }

@@ -19,6 +19,8 @@ Partial Public Class Restaurant
         'Chaine de conexion vars
         Dim myConnectionString As String = ""
         Dim server As String = ""
+        Dim utilisateur As String = ""
+        Dim mot_de_passe As String = ""
 
         'Databank NAMES
         Dim dbs As String = ""
@@ -28,6 +30,8 @@ Partial Public Class Restaurant
 
         READ_XML("db", "nom_base", dbs)
         READ_XML("db", "adresse_ip", server)
+        READ_XML("db", "utilisateur", utilisateur)
+        READ_XML("db", "mot_de_passe", mot_de_passe)
         ' Empty settings fall back to a local server and the default database name.
         If server = "" Then
             server = "127.0.0.1"
@@ -39,14 +43,14 @@ Partial Public Class Restaurant
 
         myConnectionString = ("server=" + server + ";" _
         + "database=" + dbs + ";" _
-        + "user id=root;" _
-        + "password=;" _
+        + "user id=" + utilisateur + ";" _
+        + "password=" + mot_de_passe + ";" _
         + "pooling=true;")
 
         myCSB.Port = 3306
         myCSB.Host = server
-        myCSB.UserId = "root"
-        myCSB.Password = ""
+        myCSB.UserId = utilisateur
+        myCSB.Password = mot_de_passe
         myCSB.Direct = True
         myCSB.Database = dbs
 

@@ -142,6 +142,29 @@ namespace CalviRel.Tests
         }
 
         [Fact]
+        public void Connection_LogsInWithTheAccountOfTheSettings()
+        {
+            string config = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "configuration.xml");
+            string xml = System.IO.File.ReadAllText(config);
+            const string comptes = "'serveur_calvirel'@'localhost', 'serveur_calvirel'@'127.0.0.1'";
+            Exec("CREATE OR REPLACE USER 'serveur_calvirel'@'localhost' IDENTIFIED BY 'mdp1234', 'serveur_calvirel'@'127.0.0.1' IDENTIFIED BY 'mdp1234'");
+            Exec("GRANT SELECT ON " + Value("SELECT DATABASE()") + ".* TO " + comptes);
+            try
+            {
+                System.IO.File.WriteAllText(config, xml.Replace("<utilisateur>root</utilisateur><mot_de_passe />",
+                    "<utilisateur>serveur_calvirel</utilisateur><mot_de_passe>mdp1234</mot_de_passe>"));
+                clsXML.Init();
+                Assert.Equal("serveur_calvirel", Value("SELECT SUBSTRING_INDEX(CURRENT_USER(), '@', 1)"));
+            }
+            finally
+            {
+                System.IO.File.WriteAllText(config, xml);
+                clsXML.Init();
+                Exec("DROP USER " + comptes);
+            }
+        }
+
+        [Fact]
         public void CheckLogin_AnswersEachCase_AndTheLicenceStaysInForce()
         {
             Exec("INSERT INTO tbl_profils (num_profil, autorisation) VALUES (901, REPEAT('1', 60))");

@@ -594,6 +594,25 @@ Public Class NoteJobsTests
     End Sub
 
     <Fact>
+    Public Sub Connection_logs_in_with_the_account_of_the_settings()
+        Dim comptes = "'serveur_pocket'@'localhost', 'serveur_pocket'@'127.0.0.1'"
+        Sql("CREATE OR REPLACE USER 'serveur_pocket'@'localhost' IDENTIFIED BY 'mdp1234', 'serveur_pocket'@'127.0.0.1' IDENTIFIED BY 'mdp1234'")
+        Sql("GRANT ALL ON " & Base & ".* TO " & comptes)
+        Ecran.conn.Close()
+        UPDATE_XML("db", "utilisateur", "serveur_pocket")
+        UPDATE_XML("db", "mot_de_passe", "mdp1234")
+        Ecran.ArrancarConexion()
+        ex_comm.CommandText = "SELECT SUBSTRING_INDEX(CURRENT_USER(), '@', 1)"
+        Dim compte = ex_comm.ExecuteScalar().ToString()
+        Ecran.conn.Close()
+        UPDATE_XML("db", "utilisateur", "root")
+        UPDATE_XML("db", "mot_de_passe", "")
+        Ecran.ArrancarConexion()
+        Sql("DROP USER " & comptes)
+        Assert.Equal("serveur_pocket", compte)
+    End Sub
+
+    <Fact>
     Public Sub About_box_opens_from_the_function_menu()
         Dim vu = False
         Quand(Of frmFonction)(Sub(f)
